@@ -327,7 +327,7 @@ Partial Public Class BatchCoding
                         ' Only a first argument whose extension is SLDASM (any case) is loaded as
                         ' a source BOM. Other arguments are ignored.
                         If GetRightStr2(g_cmd_list(0), ".", True).ToUpper = "SLDASM" Then
-                            SelectedFilePath.Text = g_cmd_list(0)
+                            SelectedFilePath.Text = Replace(g_cmd_list(0), "/", "\")
                             GetSourceBOM()
                         End If
                     End If

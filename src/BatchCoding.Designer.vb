@@ -289,7 +289,7 @@ Partial Class BatchCoding
         Me.Reg = New System.Windows.Forms.Button()
         Me.ButtonGetID = New System.Windows.Forms.Button()
         Me.GroupBox6 = New System.Windows.Forms.GroupBox()
-        Me.S_SelmeVikLic = New System.Windows.Forms.CheckBox()
+        Me.S_AutoWorksLic = New System.Windows.Forms.CheckBox()
         Me.New_SN = New System.Windows.Forms.CheckBox()
         Me.SN = New System.Windows.Forms.TextBox()
         Me.GroupBox7 = New System.Windows.Forms.GroupBox()
@@ -3144,7 +3144,7 @@ Partial Class BatchCoding
         '
         Me.GroupBox6.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.GroupBox6.Controls.Add(Me.S_SelmeVikLic)
+        Me.GroupBox6.Controls.Add(Me.S_AutoWorksLic)
         Me.GroupBox6.Controls.Add(Me.New_SN)
         Me.GroupBox6.Controls.Add(Me.SN)
         Me.GroupBox6.Location = New System.Drawing.Point(530, 166)
@@ -3154,16 +3154,16 @@ Partial Class BatchCoding
         Me.GroupBox6.TabStop = False
         Me.GroupBox6.Text = "注册码信息"
         '
-        'S_SelmeVikLic
+        'S_AutoWorksLic
         '
-        Me.S_SelmeVikLic.AutoSize = True
-        Me.S_SelmeVikLic.Location = New System.Drawing.Point(14, 87)
-        Me.S_SelmeVikLic.Margin = New System.Windows.Forms.Padding(2)
-        Me.S_SelmeVikLic.Name = "S_SelmeVikLic"
-        Me.S_SelmeVikLic.Size = New System.Drawing.Size(126, 16)
-        Me.S_SelmeVikLic.TabIndex = 106
-        Me.S_SelmeVikLic.Text = "MelvoVia统一授权"
-        Me.S_SelmeVikLic.UseVisualStyleBackColor = True
+        Me.S_AutoWorksLic.AutoSize = True
+        Me.S_AutoWorksLic.Location = New System.Drawing.Point(14, 87)
+        Me.S_AutoWorksLic.Margin = New System.Windows.Forms.Padding(2)
+        Me.S_AutoWorksLic.Name = "S_AutoWorksLic"
+        Me.S_AutoWorksLic.Size = New System.Drawing.Size(126, 16)
+        Me.S_AutoWorksLic.TabIndex = 106
+        Me.S_AutoWorksLic.Text = "MelvoVia统一授权"
+        Me.S_AutoWorksLic.UseVisualStyleBackColor = True
         '
         'New_SN
         '

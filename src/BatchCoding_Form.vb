@@ -159,7 +159,7 @@ Partial Public Class BatchCoding
             Dim SelPath As String
             Dim iDialog As New FolderBrowserDialog
             If iDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-                SelPath = iDialog.SelectedPath
+                SelPath = Replace(iDialog.SelectedPath, "/", "\")
                 If SelPath = "" Then Exit Sub
                 ' A trailing backslash is guaranteed before the path is stored and scanned.
                 If Microsoft.VisualBasic.Right(SelPath, 1) <> "\" Then SelPath = SelPath + "\"
@@ -212,7 +212,7 @@ Partial Public Class BatchCoding
         End With
 
         If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            SelectedFilePath.Text = ofd.FileName
+            SelectedFilePath.Text = Replace(ofd.FileName, "/", "\")
         End If
         ofd.Dispose()
         ofd = Nothing
@@ -271,7 +271,7 @@ Partial Public Class BatchCoding
             If iDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 If iDialog.FileName <> "" Then
                     ReDim strArray(iDialog.FileNames.Length)
-                    strArray = iDialog.FileNames
+                    strArray = Array.ConvertAll(iDialog.FileNames, Function(f) Replace(f, "/", "\"))
                     For k As Integer = 0 To strArray.Length - 1
                         t = True
                         ' This is set as soon as any file is chosen, even if every file turns out
