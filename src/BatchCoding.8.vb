@@ -340,6 +340,8 @@ Partial Public Class BatchCoding
             ' previous configuration are not shown again.
             g_FilePathErr = New List(Of String)()
             g_Cutlist = Nothing
+            g_FilePath = New List(Of String)({swDocPath})
+            g_FileRefCfg = New List(Of String)({ConfigName})
 
 
             ' Only an .SLDASM extension walks references; any other file is read as a part cut

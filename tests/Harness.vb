@@ -46,8 +46,28 @@ Friend Class Harness
         Return p.Replace("/", "\")
     End Function
 
+    ''' <summary>Runs SQL on the test's database copy.</summary>
+    Public Sub Sql(ByVal sql As String, ByVal ParamArray values() As Object)
+        Assert.NotEqual(-1, PublicVariables.ExecuteSQLite(sql, "test", "", values))
+    End Sub
+
     Public Function Text(ByVal winPath As String) As String
         Return File.ReadAllText(winPath.Replace("\", "/"))
+    End Function
+
+    ''' <summary>The next file dialog opens these files (\- or /-paths).</summary>
+    Public Sub ChooseFiles(ByVal ParamArray paths() As String)
+        OnDialog = Sub(d)
+                       Dim cb = d.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                       cb.Text = String.Join(" ", paths.Select(Function(p) """" & p.Replace("\", "/") & """"))
+                       d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                       OnDialog = Nothing
+                   End Sub
+    End Sub
+
+    ''' <summary>Cell values of a grid row as text.</summary>
+    Public Function Row(ByVal i As Integer) As String()
+        Return Form.DataGridViewFiles.Rows(i).Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)).ToArray()
     End Function
 
     Private Sub Watch_Tick(sender As Object, e As EventArgs) Handles Watch.Tick
@@ -55,7 +75,7 @@ Friend Class Harness
             If f Is Form OrElse Not f.Visible Then Continue For
             Dim fi As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If fi Is Nothing Then
-                Messages.Add(f.Text)
+                Messages.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
                 If OnDialog IsNot Nothing Then OnDialog(f)
                 If f.Visible Then f.Close()
                 Continue For
