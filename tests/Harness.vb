@@ -93,5 +93,6 @@ Friend Class Harness
         Watch.Stop()
         If Form IsNot Nothing Then Form.Close() : Form.Dispose()
         Application.DoEvents()
+        Directory.Delete(Folder, True)
     End Sub
 End Class
