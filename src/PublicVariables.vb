@@ -130,16 +130,7 @@ Public Module PublicVariables
         If mode <> 8 And G_SQLDB = False Then Return QuerySQLite(sql, If(mode = 2, "", err), values)
         Try
             If strConn = "" Then strConn = "Persist Security Info=False;Data Source=" & G_serverName & ";Initial Catalog=" & G_dbName & ";User ID=" & G_dbUser & ";Password=" & G_dbPassword
-            Using conn As New SqlConnection(strConn)
-                conn.Open()
-                Dim cmd As New SqlCommand(sql, conn)
-                For i As Integer = 0 To UBound(values)
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Dim dt As New DataTable
-                dt.Load(cmd.ExecuteReader())
-                Return dt
-            End Using
+            Return RunSQL(New SqlConnection(strConn), sql, values)
         Catch ex As Exception
             If mode <> 2 And err <> "" Then MsgBox(ex.Message & vbCrLf & "错误位置：" & err)
             Return Nothing
@@ -149,38 +140,41 @@ Public Module PublicVariables
     '本地SQLite查询，出错返回Nothing；err给出位置时提示错误
     Public Function QuerySQLite(ByVal sql As String, ByVal err As String, ByVal ParamArray values() As Object) As DataTable
         Try
-            Using conn As New SQLiteConnection("Data Source=" & G_SQLiteFile)
-                conn.Open()
-                Dim cmd As New SQLiteCommand(SQLiteText(sql), conn)
-                For i As Integer = 0 To UBound(values)
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Dim dt As New DataTable
-                dt.Load(cmd.ExecuteReader())
-                Return dt
-            End Using
+            Return RunSQL(New SQLiteConnection("Data Source=" & G_SQLiteFile), SQLiteText(sql), values)
         Catch ex As Exception
             If err <> "" Then MsgBox(ex.Message & vbCrLf & "错误位置：" & err)
             Return Nothing
         End Try
     End Function
 
-    '本地SQLite执行，返回受影响的行数，出错返回-1；dbFile为空时使用程序目录下的数据库
-    Public Function ExecuteSQLite(ByVal sql As String, ByVal err As String, ByVal dbFile As String, ByVal ParamArray values() As Object) As Integer
+    '本地SQLite执行，成功返回True；dbFile为空时使用程序目录下的数据库
+    Public Function ExecuteSQLite(ByVal sql As String, ByVal err As String, ByVal dbFile As String, ByVal ParamArray values() As Object) As Boolean
         Try
             If dbFile = "" Then dbFile = G_SQLiteFile
-            Using conn As New SQLiteConnection("Data Source=" & dbFile)
-                conn.Open()
-                Dim cmd As New SQLiteCommand(SQLiteText(sql), conn)
-                For i As Integer = 0 To UBound(values)
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteNonQuery()
-            End Using
+            RunSQL(New SQLiteConnection("Data Source=" & dbFile), SQLiteText(sql), values)
+            Return True
         Catch ex As Exception
             If err <> "" Then MsgBox(ex.Message & vbCrLf & "错误位置：" & err)
-            Return -1
+            Return False
         End Try
+    End Function
+
+    '在连接上执行语句，values依次填入参数@p0、@p1……，返回结果行
+    Private Function RunSQL(ByVal conn As Common.DbConnection, ByVal sql As String, ByVal values() As Object) As DataTable
+        Using conn
+            conn.Open()
+            Dim cmd As Common.DbCommand = conn.CreateCommand()
+            cmd.CommandText = sql
+            For i As Integer = 0 To UBound(values)
+                Dim p As Common.DbParameter = cmd.CreateParameter()
+                p.ParameterName = "@p" & i
+                p.Value = values(i)
+                cmd.Parameters.Add(p)
+            Next
+            Dim dt As New DataTable
+            dt.Load(cmd.ExecuteReader())
+            Return dt
+        End Using
     End Function
 
     ''' <summary>

@@ -18,8 +18,7 @@ Public Class CodeTableTests
         Using h As New Harness
             Dim p = h.Doc("p.SLDPRT", "[Configuration:Default]")
             Dim f = h.Start()
-            h.ChooseFiles(p)
-            f.btnAddFiles.PerformClick()
+            h.AddFiles(p)
             f.标准件入库ToolStripMenuItem.PerformClick()
             Assert.Equal("MelvoVia批量编码器未获得所需授权。", h.Messages.Last())
         End Using
@@ -36,8 +35,7 @@ Public Class CodeTableTests
             PublicVariables.SetOption("BC_Server3", "localhost,1;Connect Timeout=1")
             Dim p = h.Doc("p.SLDPRT", "[Configuration:Default]")
             Dim f = h.Start()
-            h.ChooseFiles(p)
-            f.btnAddFiles.PerformClick()
+            h.AddFiles(p)
             f.DataGridViewFiles.Rows(0).Cells(12).Value = "B-01"
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(0).Cells(12)
             f.反向查询ToolStripMenuItem.PerformClick()

@@ -6,8 +6,7 @@ Public Class CodingTests
     Private Function StartWith(ByVal h As Harness, ByVal ParamArray names() As String) As BatchCoding
         Dim paths = names.Select(Function(n) h.Doc(n, "[Configuration:Default]", "产品分类=10")).ToArray()
         Dim f = h.Start()
-        h.ChooseFiles(paths)
-        f.btnAddFiles.PerformClick()
+        h.AddFiles(paths)
         Return f
     End Function
 

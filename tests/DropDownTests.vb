@@ -36,8 +36,7 @@ Public Class DropDownTests
             Next
             Dim p = h.Doc("p.SLDPRT", "ActiveConfiguration=Default", "[Configuration:Default]", "[Configuration:Alt]")
             Dim f = h.Start()
-            h.ChooseFiles(p)
-            f.btnAddFiles.PerformClick()
+            h.AddFiles(p)
 
             ' Narrow columns keep every cell in view, so choosing one does not scroll the grid.
             For Each c As DataGridViewColumn In f.DataGridViewFiles.Columns

@@ -5,8 +5,7 @@ Public Class ExtractTests
             Dim a = h.Doc("AB12_底板.SLDPRT", "[Configuration:Default]")
             Dim c = h.Doc("CD34侧板.SLDPRT", "[Configuration:Default]")
             Dim f = h.Start()
-            h.ChooseFiles(a, c)
-            f.btnAddFiles.PerformClick()
+            h.AddFiles(a, c)
             f.BC_NotPopWin.Checked = True
             For Each rule In {"L-提取左侧长度|4|AB12", "R-提取右侧长度|2|底板", "M-提取中间长度|3-2|12"}
                 Dim r = rule.Split("|"c)

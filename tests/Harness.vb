@@ -48,7 +48,7 @@ Friend Class Harness
 
     ''' <summary>Runs SQL on the test's database copy.</summary>
     Public Sub Sql(ByVal sql As String, ByVal ParamArray values() As Object)
-        Assert.NotEqual(-1, PublicVariables.ExecuteSQLite(sql, "test", "", values))
+        Assert.True(PublicVariables.ExecuteSQLite(sql, "test", "", values))
     End Sub
 
     Public Function Text(ByVal winPath As String) As String
@@ -63,6 +63,12 @@ Friend Class Harness
                        d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
                        OnDialog = Nothing
                    End Sub
+    End Sub
+
+    ''' <summary>Adds files to the list through 添加文件 and its dialog.</summary>
+    Public Sub AddFiles(ByVal ParamArray paths() As String)
+        ChooseFiles(paths)
+        Form.btnAddFiles.PerformClick()
     End Sub
 
     ''' <summary>Cell values of a grid row as text.</summary>

@@ -6,8 +6,7 @@ Public Class ListTests
         File.SetLastWriteTime(a.Replace("\", "/"), Now.AddHours(-2))
         File.SetLastWriteTime(b.Replace("\", "/"), Now.AddHours(-1))
         Dim f = h.Start()
-        h.ChooseFiles(a, b, c)
-        f.btnAddFiles.PerformClick()
+        h.AddFiles(a, b, c)
         Return f
     End Function
 

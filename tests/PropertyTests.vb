@@ -3,8 +3,7 @@ Public Class PropertyTests
 
     Private Function AddPart(ByVal h As Harness, ByVal f As BatchCoding) As String
         Dim p = h.Doc("p.SLDPRT", Part.Split("|"c))
-        h.ChooseFiles(p)
-        f.btnAddFiles.PerformClick()
+        h.AddFiles(p)
         f.DataGridViewFiles.Rows(0).Cells(4).Value = "MV302100001"
         f.DataGridViewFiles.Rows(0).Cells(7).Value = "30"
         Return p

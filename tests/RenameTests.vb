@@ -37,8 +37,7 @@ Public Class RenameTests
             Dim p = Part(h, "p.SLDPRT", "代号=P1", "名称=底板")
             Dim asm = h.Doc("up\asm.SLDASM", "[Configuration:Default]", "[References:Default]", p & "|Default|0|0")
             Dim f = h.Start()
-            h.ChooseFiles(p)
-            f.btnAddFiles.PerformClick()
+            h.AddFiles(p)
             f.重新命名ToolStripMenuItem.PerformClick()
             Dim newPart = h.WinFolder & "\MelvoVia_P1_底板.SLDPRT"
             Assert.True(File.Exists(newPart.Replace("\", "/")))
@@ -58,8 +57,7 @@ Public Class RenameTests
             Part(h, "t.SLDPRT", "类型=自制", "代号=T1", "名称=板")
             Part(h, "T1_板.SLDPRT")
             Dim f = h.Start()
-            h.ChooseFiles({"s", "m", "SK-1", "t"}.Select(Function(n) h.WinFolder & "\" & n & ".SLDPRT").ToArray())
-            f.btnAddFiles.PerformClick()
+            h.AddFiles({"s", "m", "SK-1", "t"}.Select(Function(n) h.WinFolder & "\" & n & ".SLDPRT").ToArray())
             f.BC_Rename.Text = "[^SK=1]:K_<代号>|[类型=标准件]:<代号>_<名称>_<规格>|[类型=!标准件]:<代号>_<名称>"
             f.CheckBoxRnOnly.Checked = True
             f.btnRename.PerformClick()
