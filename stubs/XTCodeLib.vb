@@ -30,19 +30,6 @@ Namespace XTCodeLib
             Directory.CreateDirectory(folder)
 
             Using stream As New FileStream(Path.Combine(folder, "LastCodes.txt"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.ReadWrite)
-                ' The file stays locked while it is read and rewritten, so two programs never get the
-                ' same number; one that finds it locked waits up to about five seconds.
-                Dim tries As Integer = 0
-                Do
-                    Try
-                        stream.Lock(0, 1)
-                        Exit Do
-                    Catch ex As IOException When tries < 100
-                        tries += 1
-                        Threading.Thread.Sleep(50)
-                    End Try
-                Loop
-
                 ' Each line is the last number issued, a tab, and the rule.
                 Dim lastNumbers As New Dictionary(Of String, Integer)
                 Dim reader As New StreamReader(stream, Encoding.UTF8)
@@ -68,7 +55,6 @@ Namespace XTCodeLib
                     writer.WriteLine(pair.Value.ToString() & vbTab & pair.Key)
                 Next
                 writer.Flush()
-                stream.Unlock(0, 1)
 
                 Return String.Join(";", codes)
             End Using
