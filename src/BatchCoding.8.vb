@@ -423,9 +423,10 @@ Partial Public Class BatchCoding
                 G_SksInfo = "    您的软件为免费体验版，不支持设置选项修改。" & vbCrLf & "    感谢您的参与和评估，如有任何问题，请联系我们。"
                 Dim frm As New MelvoViaSoft
                 frm.ShowDialog()
-                ' Changing the tab raises Selected again for TabPageReg, which this check lets
-                ' through.
-                TabControlMain.SelectedTab = TabPageReg
+                ' The tab is changed after this handler returns (Mono keeps drawing a page chosen
+                ' inside its own Selected event); it raises Selected again for TabPageReg, which
+                ' this check lets through.
+                BeginInvoke(New MethodInvoker(Sub() TabControlMain.SelectedTab = TabPageReg))
                 Exit Sub
             End If
         End If

@@ -1345,7 +1345,6 @@ Partial Class BatchCoding
         Me.DGVComboList.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.DGVComboList.Font = New System.Drawing.Font("宋体", 10.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(134, Byte))
         Me.DGVComboList.FormattingEnabled = True
-        Me.DGVComboList.ItemHeight = 14
         Me.DGVComboList.Location = New System.Drawing.Point(21, 267)
         Me.DGVComboList.Name = "DGVComboList"
         Me.DGVComboList.Size = New System.Drawing.Size(62, 22)

@@ -333,9 +333,8 @@ Partial Public Class BatchCoding
 
             If updown = "U" Then
                 If rowIndex > 0 Then
-                    ' Every cell value passes through String here, so non-text cells such as the
-                    ' check column are written back from their text form.
-                    Dim t_Value(ColCount) As String
+                    ' Every cell value is copied as it is, so the check column keeps its Boolean.
+                    Dim t_Value(ColCount) As Object
                     For j As Integer = 0 To ColCount
                         t_Value(j) = t_DataGridView.Rows(rowIndex).Cells(j).Value
                     Next
@@ -358,7 +357,7 @@ Partial Public Class BatchCoding
             Else
                 ' RowCount here is the last row index, so the last row cannot move down.
                 If rowIndex < RowCount Then
-                    Dim t_Value(ColCount) As String
+                    Dim t_Value(ColCount) As Object
                     For j As Integer = 0 To ColCount
                         t_Value(j) = t_DataGridView.Rows(rowIndex).Cells(j).Value
                     Next

@@ -65,31 +65,31 @@ Public Module PublicVariables
 #End Region
 
 #Region "字符串函数"
-    '第一个符号左侧的字符；没有该符号时返回原字符串
+    '第一个符号左侧的字符；没有该符号时返回原字符串（空值返回空字符串）
     Public Function GetLeftStr(ByVal str As String, ByVal sign As String, Optional ByVal IgnoreCase As Boolean = True) As String
         Dim i As Integer = InStr(1, str, sign, If(IgnoreCase, CompareMethod.Text, CompareMethod.Binary))
-        If i = 0 Then Return str
+        If i = 0 Then Return If(str, "")
         Return Strings.Left(str, i - 1)
     End Function
 
-    '第一个符号右侧的字符；没有该符号时返回原字符串
+    '第一个符号右侧的字符；没有该符号时返回原字符串（空值返回空字符串）
     Public Function GetRightStr(ByVal str As String, ByVal sign As String, Optional ByVal IgnoreCase As Boolean = True) As String
         Dim i As Integer = InStr(1, str, sign, If(IgnoreCase, CompareMethod.Text, CompareMethod.Binary))
-        If i = 0 Then Return str
+        If i = 0 Then Return If(str, "")
         Return Mid(str, i + Len(sign))
     End Function
 
-    '最后一个符号左侧的字符；没有该符号时返回原字符串
+    '最后一个符号左侧的字符；没有该符号时返回原字符串（空值返回空字符串）
     Public Function GetLeftStr2(ByVal str As String, ByVal sign As String, Optional ByVal IgnoreCase As Boolean = True) As String
         Dim i As Integer = InStrRev(str, sign, -1, If(IgnoreCase, CompareMethod.Text, CompareMethod.Binary))
-        If i = 0 Then Return str
+        If i = 0 Then Return If(str, "")
         Return Strings.Left(str, i - 1)
     End Function
 
-    '最后一个符号右侧的字符；没有该符号时返回原字符串
+    '最后一个符号右侧的字符；没有该符号时返回原字符串（空值返回空字符串）
     Public Function GetRightStr2(ByVal str As String, ByVal sign As String, Optional ByVal IgnoreCase As Boolean = True) As String
         Dim i As Integer = InStrRev(str, sign, -1, If(IgnoreCase, CompareMethod.Text, CompareMethod.Binary))
-        If i = 0 Then Return str
+        If i = 0 Then Return If(str, "")
         Return Mid(str, i + Len(sign))
     End Function
 

@@ -69,16 +69,18 @@ Public Class ListTests
     Public Sub RowsMoveUpAndDownAreRemovedAndReset()
         Using h As New Harness
             Dim f = StartWithThree(h)
-            Dim names = Function() String.Join(",", f.DataGridViewFiles.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(2).Value)))
+            ' "+" marks a ticked box: Mono draws one ticked only for a Boolean True.
+            Dim names = Function() String.Join(",", f.DataGridViewFiles.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(2).Value & If(Equals(r.Cells(0).Value, True), "+", "")))
+            f.DataGridViewFiles.Rows(0).Cells(0).Value = False
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(1).Cells(2)
             f.TSM_Up.PerformClick()
-            Assert.Equal("b.SLDASM,a.SLDPRT,c-N.SLDPRT", names())
+            Assert.Equal("b.SLDASM+,a.SLDPRT,c-N.SLDPRT+", names())
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(1).Cells(2)
             f.TSM_Down.PerformClick()
-            Assert.Equal("b.SLDASM,c-N.SLDPRT,a.SLDPRT", names())
+            Assert.Equal("b.SLDASM+,c-N.SLDPRT+,a.SLDPRT", names())
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(0).Cells(2)
             f.TSM_Del.PerformClick()
-            Assert.Equal("c-N.SLDPRT,a.SLDPRT", names())
+            Assert.Equal("c-N.SLDPRT+,a.SLDPRT", names())
             f.重置ToolStripMenuItem.PerformClick()
             Assert.Equal(0, f.DataGridViewFiles.Rows.Count)
             Assert.True(f.btnAddFolder.Enabled And f.CheckBoxSubFolder.Checked)

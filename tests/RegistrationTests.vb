@@ -57,7 +57,9 @@ Public Class RegistrationTests
         Using h As New Harness
             Dim f = h.Start()
             f.TabControlMain.SelectedTab = f.TabPageSettings
+            Application.DoEvents()
             Assert.Same(f.TabPageReg, f.TabControlMain.SelectedTab)
+            Assert.True(f.TabPageReg.Visible And Not f.TabPageSettings.Visible)
             Assert.Contains(h.Messages, Function(m) m.StartsWith("MelvoVia 免费体验版:") And m.Contains("不支持设置选项修改"))
         End Using
     End Sub
