@@ -58,7 +58,7 @@ Partial Public Class BatchCoding
 
             hitStr = False
 
-            OrgName = ""
+            OrgName = DataGridViewFiles.Rows(row).Cells(iFileName).Value
             OrgName = PublicVariables.GetLeftStr2(OrgName, ".", True)
             Dim useCfg As String = cfg
 
@@ -77,6 +77,7 @@ Partial Public Class BatchCoding
                 madoc = CType(Me.g_dmDocMgr.GetDocument(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, mtype, True, openerror), SwDMDocument18)
 
                 useCfg = CType(madoc.ConfigurationManager, SwDMConfigurationMgr).GetActiveConfigurationName
+                madoc.CloseDoc()
             End If
 
             If Me.BC_ReplaceReName.Checked Then
@@ -89,7 +90,6 @@ Partial Public Class BatchCoding
                 If Me.BC_ReplaceReName.Checked Then OrgName = Replace(OrgName, Me.BC_SearchStr.Text, Me.BC_NewStr.Text)
                 OrgName = Me.BC_Prefix.Text & OrgName
                 OrgName = OrgName & Me.BC_Suffix.Text
-                OrgName = OrgName + "." & PublicVariables.GetRightStr2(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, ".", True).ToUpper
             ElseIf Me.BC_PropReName.Checked Then
                 ' Rules are tried in order, and the first one that fires renames the file and ends
                 ' the loop.
@@ -104,6 +104,8 @@ Partial Public Class BatchCoding
                                 s = Me.GetReplaceStrFromProp(DataGridViewFiles.Rows(row).Cells(iCodePath).Value,
                                                               DataGridViewFiles.Rows(row).Cells(iConfig).Value,
                                                               st(i, 0), "")
+                            Else
+                                s = st(i, 0)
                             End If
                         End If
 
@@ -142,18 +144,26 @@ Partial Public Class BatchCoding
                                     ' The drawing is opened writable so that the reference change
                                     ' can be saved.
                                     modoc = CType(Me.g_dmDocMgr.GetDocument(drwFileNew, mtype, False, openerror), SwDMDocument18)
+                                    ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                                    If modoc IsNot Nothing Then
+                                        Try
+                                            Dim opt As SwDMSearchOption
+                                            opt = Me.g_dmDocMgr.GetSearchOptionObject
 
-                                    Dim opt As SwDMSearchOption
-                                    opt = Me.g_dmDocMgr.GetSearchOptionObject
+                                            fileName = modoc.GetAllExternalReferences4(opt, strName, propName, configs)
 
-                                    fileName = modoc.GetAllExternalReferences4(opt, strName, propName, configs)
+                                            ' Each reference to the model's old file name is repointed; other models stay.
+                                            If fileName IsNot Nothing Then
+                                                For Each r In fileName
+                                                    If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(f3, "\", True)) Then modoc.ReplaceReference(r, f0)
+                                                Next
+                                            End If
 
-                                    ' The first external reference is taken to be the renamed
-                                    ' part.
-                                    Call modoc.ReplaceReference(fileName(0), f0)
-
-                                    Call modoc.Save()
-                                    Call modoc.CloseDoc()
+                                            Call modoc.Save()
+                                        Finally
+                                            Call modoc.CloseDoc()
+                                        End Try
+                                    End If
                                 End If
                             End If
 
@@ -189,6 +199,8 @@ Partial Public Class BatchCoding
                                     s = Me.GetReplaceStrFromProp(DataGridViewFiles.Rows(row).Cells(iCodePath).Value,
                                                                   DataGridViewFiles.Rows(row).Cells(iConfig).Value,
                                                                   st(i, 0), "")
+                                Else
+                                    s = st(i, 0)
                                 End If
                             End If
 
@@ -216,16 +228,26 @@ Partial Public Class BatchCoding
                                         mtype = Me.GetDocType(drwFileNew)
 
                                         modoc = CType(Me.g_dmDocMgr.GetDocument(drwFileNew, mtype, False, openerror), SwDMDocument18)
+                                        ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                                        If modoc IsNot Nothing Then
+                                            Try
+                                                Dim opt As SwDMSearchOption
+                                                opt = Me.g_dmDocMgr.GetSearchOptionObject
 
-                                        Dim opt As SwDMSearchOption
-                                        opt = Me.g_dmDocMgr.GetSearchOptionObject
+                                                fileName = modoc.GetAllExternalReferences4(opt, strName, propName, configs)
 
-                                        fileName = modoc.GetAllExternalReferences4(opt, strName, propName, configs)
+                                                ' Each reference to the model's old file name is repointed; other models stay.
+                                                If fileName IsNot Nothing Then
+                                                    For Each r In fileName
+                                                        If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(f3, "\", True)) Then modoc.ReplaceReference(r, f0)
+                                                    Next
+                                                End If
 
-                                        Call modoc.ReplaceReference(fileName(0), f0)
-
-                                        Call modoc.Save()
-                                        Call modoc.CloseDoc()
+                                                Call modoc.Save()
+                                            Finally
+                                                Call modoc.CloseDoc()
+                                            End Try
+                                        End If
                                     End If
                                 End If
 
@@ -234,11 +256,11 @@ Partial Public Class BatchCoding
                         End If
                     End If
                 Next
-                ' The final name is always built from the whole rename text with useCfg, whatever
-                ' the rule loop did.
-                OrgName = Me.GetReplaceStrFromProp(DataGridViewFiles.Rows(row).Cells(iCodePath).Value,
+                ' The final name is built with useCfg from the template of the rule that fired;
+                ' when none fired, the file keeps its base name.
+                If i <= UBound(st) Then OrgName = Me.GetReplaceStrFromProp(DataGridViewFiles.Rows(row).Cells(iCodePath).Value,
                                                                   useCfg,
-                                                                  Me.BC_Rename.Text, "")
+                                                                  st(i, 0), "")
             End If
 
             If fileType = "" Then

@@ -73,10 +73,9 @@ Partial Public Class BatchCoding
                             If ArrRen2(K, 1) = "" Then
                                 TmpProp = ""
                                 If ArrRen2(K, 0) <> "" Then
-                                    ' The template is expanded only when it contains "<".
-                                    ' Otherwise NewName stays empty and the file is renamed to
-                                    ' just its extension.
-                                    If InStr(ArrRen2(K, 0), "<") <> 0 Then TmpProp = GetReplaceStrFromProp(DataGridViewFiles.Rows(j).Cells(iCodePath).Value, DataGridViewFiles.Rows(j).Cells(iConfig).Value, ArrRen2(K, 0), "")
+                                    ' The template is expanded when it contains "<";
+                                    ' otherwise its text is the new name as it stands.
+                                    If InStr(ArrRen2(K, 0), "<") <> 0 Then TmpProp = GetReplaceStrFromProp(DataGridViewFiles.Rows(j).Cells(iCodePath).Value, DataGridViewFiles.Rows(j).Cells(iConfig).Value, ArrRen2(K, 0), "") Else TmpProp = ArrRen2(K, 0)
                                 End If
                                 NewName = TmpProp
                                 NewB = "." & GetRightStr2(DataGridViewFiles.Rows(j).Cells(iFileName).Value, ".", True)
@@ -107,17 +106,25 @@ Partial Public Class BatchCoding
                                             Dim swAsm As SwDMDocument18
                                             Dim swDMAsmX As SwDmDocumentOpenError
                                             swAsm = g_dmDocMgr.GetDocument(ccOld, DocType, False, swDMAsmX)
-                                            Dim swAsmX As SwDMSearchOption
-                                            swAsmX = g_dmDocMgr.GetSearchOptionObject()
-                                            swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
-                                            ' Only the first external reference the drawing
-                                            ' reports is replaced. This relies on the renamed
-                                            ' model being listed first.
-                                            swAsm.ReplaceReference(swAllValues(0), NewFilePath)
-                                            ' Save must come before CloseDoc, or the replaced
-                                            ' reference is lost.
-                                            swAsm.Save()
-                                            swAsm.CloseDoc()
+                                            ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                                            If swAsm IsNot Nothing Then
+                                                Try
+                                                    Dim swAsmX As SwDMSearchOption
+                                                    swAsmX = g_dmDocMgr.GetSearchOptionObject()
+                                                    swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
+                                                    ' Each reference to the model's old file name is repointed; other models stay.
+                                                    If swAllValues IsNot Nothing Then
+                                                        For Each r In swAllValues
+                                                            If UCase(GetRightStr2(r, "\", True)) = UCase(GetRightStr2(OldFilePath, "\", True)) Then swAsm.ReplaceReference(r, NewFilePath)
+                                                        Next
+                                                    End If
+                                                    ' Save must come before CloseDoc, or the replaced
+                                                    ' reference is lost.
+                                                    swAsm.Save()
+                                                Finally
+                                                    swAsm.CloseDoc()
+                                                End Try
+                                            End If
                                         End If
                                     End If
                                 End If
@@ -156,7 +163,7 @@ Partial Public Class BatchCoding
                                 If Status = True Then
                                     TmpProp = ""
                                     If ArrRen2(K, 0) <> "" Then
-                                        If InStr(ArrRen2(K, 0), "<") <> 0 Then TmpProp = GetReplaceStrFromProp(DataGridViewFiles.Rows(j).Cells(iCodePath).Value, DataGridViewFiles.Rows(j).Cells(iConfig).Value, ArrRen2(K, 0), "")
+                                        If InStr(ArrRen2(K, 0), "<") <> 0 Then TmpProp = GetReplaceStrFromProp(DataGridViewFiles.Rows(j).Cells(iCodePath).Value, DataGridViewFiles.Rows(j).Cells(iConfig).Value, ArrRen2(K, 0), "") Else TmpProp = ArrRen2(K, 0)
                                     End If
                                     NewName = TmpProp
                                     NewB = "." & GetRightStr2(DataGridViewFiles.Rows(j).Cells(iFileName).Value, ".", True)
@@ -180,12 +187,23 @@ Partial Public Class BatchCoding
                                                 Dim swAsm As SwDMDocument18
                                                 Dim swDMAsmX As SwDmDocumentOpenError
                                                 swAsm = g_dmDocMgr.GetDocument(ccOld, DocType, False, swDMAsmX)
-                                                Dim swAsmX As SwDMSearchOption
-                                                swAsmX = g_dmDocMgr.GetSearchOptionObject()
-                                                swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
-                                                swAsm.ReplaceReference(swAllValues(0), NewFilePath)
-                                                swAsm.Save()
-                                                swAsm.CloseDoc()
+                                                ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                                                If swAsm IsNot Nothing Then
+                                                    Try
+                                                        Dim swAsmX As SwDMSearchOption
+                                                        swAsmX = g_dmDocMgr.GetSearchOptionObject()
+                                                        swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
+                                                        ' Each reference to the model's old file name is repointed; other models stay.
+                                                        If swAllValues IsNot Nothing Then
+                                                            For Each r In swAllValues
+                                                                If UCase(GetRightStr2(r, "\", True)) = UCase(GetRightStr2(OldFilePath, "\", True)) Then swAsm.ReplaceReference(r, NewFilePath)
+                                                            Next
+                                                        End If
+                                                        swAsm.Save()
+                                                    Finally
+                                                        swAsm.CloseDoc()
+                                                    End Try
+                                                End If
                                             End If
                                         End If
                                     End If
@@ -228,12 +246,23 @@ Partial Public Class BatchCoding
                                     Dim swAsm As SwDMDocument18
                                     Dim swDMAsmX As SwDmDocumentOpenError
                                     swAsm = g_dmDocMgr.GetDocument(ccOld, DocType, False, swDMAsmX)
-                                    Dim swAsmX As SwDMSearchOption
-                                    swAsmX = g_dmDocMgr.GetSearchOptionObject()
-                                    swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
-                                    swAsm.ReplaceReference(swAllValues(0), NewFilePath)
-                                    swAsm.Save()
-                                    swAsm.CloseDoc()
+                                    ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                                    If swAsm IsNot Nothing Then
+                                        Try
+                                            Dim swAsmX As SwDMSearchOption
+                                            swAsmX = g_dmDocMgr.GetSearchOptionObject()
+                                            swAllValues = swAsm.GetAllExternalReferences4(swAsmX, swPropNames, swPropTypes, swPropValue)
+                                            ' Each reference to the model's old file name is repointed; other models stay.
+                                            If swAllValues IsNot Nothing Then
+                                                For Each r In swAllValues
+                                                    If UCase(GetRightStr2(r, "\", True)) = UCase(GetRightStr2(OldFilePath, "\", True)) Then swAsm.ReplaceReference(r, NewFilePath)
+                                                Next
+                                            End If
+                                            swAsm.Save()
+                                        Finally
+                                            swAsm.CloseDoc()
+                                        End Try
+                                    End If
                                 End If
                             End If
                         End If
@@ -284,7 +313,7 @@ Partial Public Class BatchCoding
                 End If
 
 
-                If OriginalReferenceOld.ToUpper <> ReplacementReference.ToUpper Then
+                If OriginalReference.ToUpper <> ReplacementReference.ToUpper Then
                     ' The second replacement is needed only when the two original paths differ.
                     ' This avoids a repeated replace and save.
                     If OriginalReferenceOld.ToUpper <> OriginalReference.ToUpper Then

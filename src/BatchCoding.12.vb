@@ -40,9 +40,11 @@ Partial Public Class BatchCoding
                     g_FilesList(iACount, 3) = DataGridViewFiles.Rows(ii).Cells(iConfig).Value
                     iACount -= 1
                 Else
-                    ' Rows that are neither part nor assembly get "[W]" at their own grid index
-                    ' instead.
-                    g_FilesList(ii, 1) = "[W]"
+                    ' Rows that are neither part nor assembly take the next slot from the top,
+                    ' with "[W]" as their path.
+                    g_FilesList(iTCount, 0) = ii
+                    g_FilesList(iTCount, 1) = "[W]"
+                    iTCount += 1
                 End If
             Next
             Err = 2
@@ -81,11 +83,12 @@ Partial Public Class BatchCoding
                             '编码方式1:根据默认配置的某个属性来实现
                             Dim tempMacro As String = ""
                             If Dir(g_FilesList(ii, 1)) <> "" And tempStr(jj, 0) <> "" Then
-                                ' The pattern is only expanded when it contains "<"; otherwise
-                                ' tempMacro stays "" and the new name is just the folder plus the
-                                ' extension.
+                                ' The pattern is expanded when it contains "<"; otherwise its
+                                ' text is the new name as it stands.
                                 If InStr(tempStr(jj, 0), "<") <> 0 Then
                                     tempMacro = GetReplaceStrFromProp(g_FilesList(ii, 1), g_FilesList(ii, 3), tempStr(jj, 0), "")
+                                Else
+                                    tempMacro = tempStr(jj, 0)
                                 End If
                             End If
                             Dim tempfn, fn, tempfe
@@ -102,7 +105,7 @@ Partial Public Class BatchCoding
                             ' against grid column 2. Value "1" selects the file on a match, and
                             ' the "!" mode has no effect here.
                             If InStr(tempStr(jj, 1), "^") <> 0 Then
-                                If Regex.IsMatch(DataGridViewFiles.Rows(ii).Cells(2).Value, tempStr(jj, 1)) Then
+                                If Regex.IsMatch(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(2).Value, tempStr(jj, 1)) Then
                                     If tempStr(jj, 2) = "1" Then
                                         bCheckProp = True
                                     Else
@@ -132,13 +135,15 @@ Partial Public Class BatchCoding
                             If Dir(g_FilesList(ii, 1)) <> "" And tempStr(jj, 0) <> "" Then
                                 If InStr(tempStr(jj, 0), "<") <> 0 Then
                                     tempMacro = GetReplaceStrFromProp(g_FilesList(ii, 1), g_FilesList(ii, 3), tempStr(jj, 0), "")
+                                Else
+                                    tempMacro = tempStr(jj, 0)
                                 End If
                             End If
                             Dim tempfn, fn, tempfe
                             tempfn = tempMacro
                             ' The extension here comes from the grid's file name column, not from
                             ' the path as in the unconditional branch.
-                            tempfe = "." & GetRightStr2(DataGridViewFiles.Rows(ii).Cells(iFileName).Value, ".", True)
+                            tempfe = "." & GetRightStr2(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iFileName).Value, ".", True)
                             fn = GetLeftStr2(g_FilesList(ii, 1), "\", True) & "\" & tempfn & tempfe
                             g_FilesList(ii, 2) = fn
                             If Dir(g_FilesList(ii, 1)) = "" Then g_FilesList(ii, 2) = ""
@@ -149,19 +154,19 @@ Partial Public Class BatchCoding
                     ' for every file.
                     Continue For
                 End If
-                If BC_ReplaceReName.Checked And Dir(DataGridViewFiles.Rows(ii).Cells(iCodePath).Value) <> "" Then
+                If BC_ReplaceReName.Checked And Dir(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iCodePath).Value) <> "" Then
                     Dim tempfn, fn, tempfe, tempfns, tempfns2
                     ' The name is upper-cased before Replace, so the search ignores case and the
                     ' result is upper case, while the extension, prefix and suffix keep their
                     ' case. Example: "bolt_m6.SLDPRT" with search "m6", new "M8" and prefix "A-"
                     ' gives "A-BOLT_M8.SLDPRT".
-                    tempfn = GetLeftStr2(DataGridViewFiles.Rows(ii).Cells(iFileName).Value, ".", True).ToUpper
-                    tempfe = "." & GetRightStr2(DataGridViewFiles.Rows(ii).Cells(iFileName).Value, ".", True)
+                    tempfn = GetLeftStr2(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iFileName).Value, ".", True).ToUpper
+                    tempfe = "." & GetRightStr2(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iFileName).Value, ".", True)
                     tempfns = BC_SearchStr.Text.ToUpper : tempfns2 = BC_NewStr.Text.ToUpper
                     If BC_ReplaceReName.Checked Then tempfn = Replace(tempfn, tempfns, tempfns2)
                     tempfn = BC_Prefix.Text & tempfn
                     tempfn &= BC_Suffix.Text
-                    fn = GetLeftStr2(DataGridViewFiles.Rows(ii).Cells(iCodePath).Value, "\", True) & "\" & tempfn & tempfe
+                    fn = GetLeftStr2(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iCodePath).Value, "\", True) & "\" & tempfn & tempfe
                     g_FilesList(ii, 2) = fn
                     If Dir(g_FilesList(ii, 1)) = "" Then g_FilesList(ii, 2) = ""
                 End If
@@ -283,7 +288,7 @@ Partial Public Class BatchCoding
             fpath.Add(templist(0))
             For ii As Integer = 0 To UBound(templist)
                 If ii <= 0 Then Continue For
-                If templist(ii - 1).ToUpper <> Strings.Left(templist(ii), Len(templist(ii - 1))).ToUpper Then fpath.Add(templist(ii))
+                If templist(ii - 1).ToUpper & "\" <> Strings.Left(templist(ii), Len(templist(ii - 1)) + 1).ToUpper Then fpath.Add(templist(ii))
             Next
 
             ' Reset only once folders are found, then filled by the searches below.
@@ -322,9 +327,10 @@ Partial Public Class BatchCoding
         ' With checkName or BC_RefNameOnly, only the text after the last "\" is compared. A
         ' document that fails to open ends in the Catch, which shows a message and returns False.
         CheckAsmReference = False
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
             Dim docType As SwDmDocumentType
-            Dim dmDoc As SwDMDocument18, dmCfgMgr As SwDMConfigurationMgr, dmCfg As SwDMConfiguration14, _
+            Dim dmCfgMgr As SwDMConfigurationMgr, dmCfg As SwDMConfiguration14, _
                 DmError As SwDmDocumentOpenError
             docType = GetDocType(parPath)
             dmDoc = CType(g_dmDocMgr.GetDocument(parPath, docType, True, DmError), SwDMDocument18)
@@ -332,7 +338,7 @@ Partial Public Class BatchCoding
             Dim tempCfg = dmCfgMgr.GetActiveConfigurationName
             dmCfg = CType(dmCfgMgr.GetConfigurationByName(tempCfg), SwDMConfiguration14)
             Dim values As Object = dmCfg.GetComponents
-            If values Is Nothing Then Exit Function
+            If values Is Nothing Then dmDoc.CloseDoc() : Exit Function
 
             ' The checkbox overrides the checkName argument.
             If BC_RefNameOnly.Checked Then checkName = True
@@ -357,6 +363,7 @@ Partial Public Class BatchCoding
             Next
             dmDoc.CloseDoc()
         Catch ex As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "Err: CheckAsmReference")
         End Try
     End Function
@@ -369,10 +376,11 @@ Partial Public Class BatchCoding
         ' returns False at once when the assembly file is missing, and sets refPathOld only on a
         ' match.
         CheckAsmReference2 = False
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
             If Dir(par_Path) = "" Then Exit Function
             Dim docType As SwDmDocumentType
-            Dim dmDoc As SwDMDocument18, dmCfgMgr As SwDMConfigurationMgr, dmCfg As SwDMConfiguration14, _
+            Dim dmCfgMgr As SwDMConfigurationMgr, dmCfg As SwDMConfiguration14, _
                 DmError As SwDmDocumentOpenError
             docType = GetDocType(par_Path)
             dmDoc = CType(g_dmDocMgr.GetDocument(par_Path, docType, True, DmError), SwDMDocument18)
@@ -384,7 +392,7 @@ Partial Public Class BatchCoding
             Dim bComp As Boolean() = Nothing
             Dim bSuper As Boolean() = Nothing
             dmCfg.GetReferencesInformation2(tempRefs, tempRefCfges, bComp, bSuper)
-            If tempRefs Is Nothing Then Exit Function
+            If tempRefs Is Nothing Then dmDoc.CloseDoc() : Exit Function
 
             If BC_RefNameOnly.Checked Then checkName = True
             For ii As Integer = 0 To UBound(tempRefs)
@@ -405,6 +413,7 @@ Partial Public Class BatchCoding
             Next
             dmDoc.CloseDoc()
         Catch ex As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "Err: CheckAsmReference2")
         End Try
     End Function
@@ -443,9 +452,8 @@ Partial Public Class BatchCoding
                 ' Only patterns containing "<" are expanded, and an empty result leaves the cell
                 ' unchanged.
                 If BC_Coding.Text <> "" AndAlso InStr(BC_Coding.Text, "<") <> 0 Then
-                    ' Reads g_FilesList, so GetFileNewName must have filled it for every grid row;
-                    ' otherwise the error lands in the Catch.
-                    tempname = GetReplaceStrFromProp(g_FilesList(ii, 0), g_FilesList(ii, 1), BC_Coding.Text, BC_CodingRule.Text)
+                    ' Each row is read from its own path and configuration.
+                    tempname = GetReplaceStrFromProp(DataGridViewFiles.Rows(ii).Cells(iCodePath).Value, DataGridViewFiles.Rows(ii).Cells(iConfig).Value, BC_Coding.Text, BC_CodingRule.Text)
                     If tempname <> "" Then DataGridViewFiles.Rows(ii).Cells(3).Value = tempname
                 End If
             Next

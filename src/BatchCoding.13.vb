@@ -358,6 +358,7 @@ Partial Public Class BatchCoding
                 skReg = skComp.CreateSubKey("Software\MelvoVia")
             End If
             skReg.SetValue("SKNewPath", path)
+            skReg.Close()
         Catch ex As Exception
             MsgBox(ex.Message + vbCrLf + "错误位置：SaveNewAsm")
         End Try
@@ -523,10 +524,9 @@ Partial Public Class BatchCoding
                     m_CLLTBNameSQL = " AND (TBName = N'" + Replace(g_CodeLevelTBName, "'", "''") + "') "
                 End If
                 If Me.BC_FilterList.Checked Then
-                    ' When BC_FilterList is checked this assignment replaces the TBName condition
-                    ' built above rather than adding to it, so only the typed text filters
-                    ' ChildrenLevel.
-                    m_CLLTBNameSQL = " AND (ChildrenLevel LIKE N'%" + Replace(g_DGVComboList, "'", "''") + "%') "
+                    ' When BC_FilterList is checked the typed text filters ChildrenLevel as well,
+                    ' in addition to the TBName condition built above.
+                    m_CLLTBNameSQL &= " AND (ChildrenLevel LIKE N'%" + Replace(g_DGVComboList, "'", "''") + "%') "
                 End If
             End If
             Select Case g_NewList(0)

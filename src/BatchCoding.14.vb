@@ -50,7 +50,7 @@ Partial Public Class BatchCoding
             End If
 
             '二级以下
-            If c > Val(g_CodeLevelCol(1, UBound(g_CodeLevelCol, 2))) Then n = UBound(g_CodeLevelCol, 2) : g_CodeLevelCol(1, UBound(g_CodeLevelCol, 2)) = "#"
+            If c > Val(g_CodeLevelCol(0, UBound(g_CodeLevelCol, 2))) Then n = UBound(g_CodeLevelCol, 2) : g_CodeLevelCol(1, UBound(g_CodeLevelCol, 2)) = "#"
             ' Each level is looked up from the ID found for the level before it, so levels must be
             ' resolved in order. The first empty cell stops the walk and leaves the deeper IDs as
             ' they were.
@@ -358,6 +358,7 @@ Partial Public Class BatchCoding
                                 Next
                                 fmSearchWin = New SearchWin
                                 fmSearchWin.ShowDialog()
+                                fmSearchWin.Dispose()
                                 '将查询到的值写入datagridview
                                 If G_SearchOK = True Then
                                     For l = 0 To UBound(G_tbNameCol3, 2)

@@ -171,7 +171,7 @@ Partial Public Class BatchCoding
 
     Private Sub 反向查询ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 反向查询ToolStripMenuItem.Click
         Try
-            If G_tbOutValueCol3.Length = 0 Then Return
+            If G_tbOutValueCol3 Is Nothing OrElse G_tbOutValueCol3.Length = 0 Then Return
             If DataGridViewFiles.Rows.Count = 0 Then Return
 
             Dim code_value As String

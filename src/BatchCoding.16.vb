@@ -102,6 +102,7 @@ Partial Public Class BatchCoding
     End Sub
 
     Private Sub DelRow_Click(sender As Object, e As EventArgs) Handles DelRow.Click
+        If DataGridViewCheckList.CurrentRow Is Nothing OrElse DataGridViewCheckList.CurrentRow.IsNewRow Then Exit Sub
         DataGridViewCheckList.Rows.Remove(DataGridViewCheckList.CurrentRow)
     End Sub
 
@@ -117,7 +118,7 @@ Partial Public Class BatchCoding
 
         ' ShellExecute returns a value above 32 on success; anything at or below 32 is an error
         ' code.
-        lRet = ShellExecute(Me.Handle, "open", sFile, sFile, SW_NORMAL, SW_NORMAL)
+        lRet = ShellExecute(Me.Handle, "open", sFile, vbNullString, vbNullString, SW_NORMAL)
 
         If lRet <= 32 Then
             MsgBox("正则表达式工具【RegexTool.exe】未找到或文件被破坏。")
@@ -455,6 +456,7 @@ Partial Public Class BatchCoding
     End Sub
 
     Private Sub DelRowCodeLevel_Click(sender As Object, e As EventArgs) Handles DelRowCodeLevel.Click
+        If DataGridViewCodeLevel.CurrentRow Is Nothing OrElse DataGridViewCodeLevel.CurrentRow.IsNewRow Then Exit Sub
         DataGridViewCodeLevel.Rows.Remove(DataGridViewCodeLevel.CurrentRow)
     End Sub
 #End Region

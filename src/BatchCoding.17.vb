@@ -212,7 +212,8 @@ Partial Public Class BatchCoding
             MyApp.Quit()
             MyApp = Nothing
 
-            ReadExcelFile = ExcelData
+            ' A sheet whose first data cell is empty holds no records.
+            ReadExcelFile = If(n = 0, Nothing, ExcelData)
         Catch ex As Exception
             ReadExcelFile = Nothing
             MsgBox(ex.Message & vbCrLf & "错误位置：ReadExcelFile")

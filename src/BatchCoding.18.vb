@@ -94,6 +94,7 @@ Partial Public Class BatchCoding
 
             sqlCnt.Open()
             TestDB = True
+            sqlCnt.Close()
             If popmsg Then
                 MsgBox("连接数据库 【" + server + "】 及实例 【" + Database + " 】成功！", vbInformation)
             End If
@@ -201,7 +202,7 @@ Partial Public Class BatchCoding
     End Sub
 
     Private Sub Update_SQL(ByVal dbname As String, ByVal sqlStr As String, ByVal ErrPlace As String)
-
+        Dim sqlConnetion As SqlConnection = Nothing
         Try
             Dim sqlConn As SqlClient.SqlConnection = Nothing
 
@@ -213,7 +214,7 @@ Partial Public Class BatchCoding
             End If
 
             Dim ds As New DataSet()
-            Dim sqlConnetion As New SqlConnection(connStr)
+            sqlConnetion = New SqlConnection(connStr)
             sqlConnetion.Open()
             Dim comm As New SqlCommand(sqlStr, sqlConnetion)
 
@@ -224,6 +225,7 @@ Partial Public Class BatchCoding
             sqlConnetion.Close()
             sqlConnetion.Dispose()
         Catch ex As Exception
+            If sqlConnetion IsNot Nothing Then sqlConnetion.Dispose()
             ' Callers get the original message with "ERR=SQL" appended directly.
             Throw New Exception(ex.Message + "ERR=SQL")
         End Try

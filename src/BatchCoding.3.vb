@@ -49,6 +49,7 @@ Partial Public Class BatchCoding
             If MyKey Is Nothing Then
 
                 MyKey = RegKey.CreateSubKey(G_SKSoftware)
+                MyKey.Close()
 
                 GetRegValue = ""
 
@@ -62,6 +63,7 @@ Partial Public Class BatchCoding
             ' Clearing the value after reading it makes it one-time, so a second call returns an
             ' empty string. The key is opened writable for this.
             MyKey.SetValue(reg, "")
+            MyKey.Close()
         Catch ex As Exception
 
             GetRegValue = ""

@@ -41,7 +41,7 @@ Partial Public Class BatchCoding
             ' skips every option below.
             If G_SQLDB = True Then
                 G_DBConnOK = False
-                If G_serverName = "" Or G_dbName = "" Or G_dbUser = "" Or G_dbUser = "" Then Exit Sub
+                If G_serverName = "" Or G_dbName = "" Or G_dbUser = "" Or G_dbPassword = "" Then Exit Sub
                 If TestDB(G_serverName, G_dbName, G_dbUser, G_dbPassword, False) = False Then Exit Sub
                 If TestSQLTable(G_dbName, "SK_CodingOptions") = False Then Exit Sub
             End If
@@ -312,7 +312,7 @@ Partial Public Class BatchCoding
                         "  Date DATE, " & vbCr & _
                         "  Company nvarchar(100) " & vbCr & _
                         ") "
-                Call ExecuteSQLite(sSQL, "", "")
+                Call G_ExecuteSQL("", sSQL, "", 1)
             End If
             Err = 5
             Call SetOption("txtTable", txtTable.Text)

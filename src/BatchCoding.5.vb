@@ -109,9 +109,9 @@ Partial Public Class BatchCoding
                 Next
 
 
-                ' Every row of SK_SQLTableColumn is deleted, not only this company's or
-                ' BC_MainTable's. One row per code-definition row is then inserted.
-                sSql = "DELETE FROM SK_SQLTableColumn "
+                ' The BC_MainTable rows are deleted, those of every company, as the licensed
+                ' load reads them all. One row per code-definition row is then inserted.
+                sSql = "DELETE FROM SK_SQLTableColumn WHERE (TBName = N'BC_MainTable') "
                 Call G_ExecuteSQL(strConn, sSql, "", 1)
                 For i = 0 To UBound(sArrCodeInfo, 1)
                     strFields = "BC_MainTable"

@@ -343,6 +343,7 @@ Partial Public Class BatchCoding
         Dim row As Integer
         Dim i As Integer
         Dim PropName As String
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
             Err = 0
             If Me.DataGridViewFiles.Rows.Count = 0 Then Exit Sub
@@ -351,7 +352,6 @@ Partial Public Class BatchCoding
 
             Dim intNum As Integer = Me.DataGridViewFiles.Rows.Count
             Dim docType As Long
-            Dim dmDoc As SwDMDocument18
             Dim dmCfgMgr As SwDMConfigurationMgr
             Dim dmCfg As SwDMConfiguration14
             Dim errDoc As SwDmDocumentOpenError
@@ -454,6 +454,7 @@ Partial Public Class BatchCoding
                 End If
                 ' Closed before the defaults loop, which needs only the grids.
                 dmDoc.CloseDoc()
+                dmDoc = Nothing
 
                 Err = 5
                 For i = 0 To DataGridViewCodeInfo.Rows.Count - 1
@@ -473,6 +474,7 @@ Partial Public Class BatchCoding
                 Next
             Next row
         Catch ex As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "错误位置：GetFinalList-" & Err)
         End Try
     End Sub

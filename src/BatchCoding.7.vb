@@ -85,10 +85,10 @@ Partial Public Class BatchCoding
 
     Private Function GetFileProp(ByVal path As String, ByVal prpname As String, ByVal cfgname As String) As String
         GetFileProp = ""
+        Dim Doc As SwDMDocument18 = Nothing
         Try
             Err = 0
             Dim docType As Long
-            Dim Doc As SwDMDocument18
             Dim cfgMgr As SwDMConfigurationMgr
             Dim Config As SwDMConfiguration14
             Dim ret As SwDmDocumentOpenError
@@ -150,6 +150,7 @@ Partial Public Class BatchCoding
 
             Err = "#GetFileProp#"
         Catch ex As Exception
+            If Doc IsNot Nothing Then Doc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "错误位置：" & "GetFileProp" & "-" & Err)
         End Try
     End Function
@@ -378,6 +379,7 @@ Partial Public Class BatchCoding
                     g_Input_OK = False
                     MsgBox("发现错误，导入中止。" & vbCrLf _
                             & "请确保模型文件（" & FilePath & "）是SOLIDWORKS 2014版之后创建或保存的， 并且没有在程序中打开。")
+                    Doc.CloseDoc()
                     Exit Sub
                 End If
                 Err1 = 1.3
@@ -435,6 +437,7 @@ Partial Public Class BatchCoding
             End If
         Catch ex As Exception
             g_Input_OK = False
+            If Doc IsNot Nothing Then Doc.CloseDoc()
             ' Err1 between 1 and 2 means the failure happened while opening the file or reading
             ' its configurations, so the open-file hint is shown instead of the raw message.
             If Err1 > 0 And Err1 < 2 Then
@@ -496,6 +499,7 @@ Partial Public Class BatchCoding
             swDoc.CloseDoc()
 
         Catch ex As Exception
+            If swDoc IsNot Nothing Then swDoc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "Err: SetCutList")
         End Try
     End Sub

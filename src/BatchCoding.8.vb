@@ -59,7 +59,7 @@ Partial Public Class BatchCoding
                 DestFolder = GetLeftStr2(DestFolder, "\", True)
             End If
             '如果源文件已经在目标目录，则不移动
-            If InStr(fileSoursePath, DestFolder) <> 0 Then
+            If InStr(fileSoursePath.ToUpper, DestFolder & "\") <> 0 Then
                 status = "#无需移动#"
                 Exit Sub
             End If
@@ -222,7 +222,7 @@ Partial Public Class BatchCoding
                 Case "M"
                     Dim strArray() As String = Strings.Split(rule, "-")
                     If UBound(strArray) > 0 Then
-                        str1 = Strings.Mid(str0, Val(strArray(0)), Val(strArray(1)))
+                        str1 = Strings.Mid(str0, Val(Strings.Mid(strArray(0), 2)), Val(strArray(1)))
                         Return str1
                     End If
                     Exit Select

@@ -20,10 +20,10 @@ Partial Public Class BatchCoding
     Private Sub GetReferencesInfo(ByVal bvConfig As ISwDMConfiguration14, ByVal parLevel As Integer, ByVal parPath As String, ByVal parCode As String, ByVal parCfg As String, ByVal parSta As String)
         ' Any exception ends the loop for this level only. A failure inside a recursive call is
         ' reported there, and the caller goes on with its next component.
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
             Dim swDMConfig As SwDMConfiguration14 = Nothing
             Dim bSuccess As Boolean = True
-            Dim dmDoc As SwDMDocument18
             Dim dmConfigMgr As SwDMConfigurationMgr
             Dim Version As Integer
             Dim swError As SwDmDocumentOpenError
@@ -140,10 +140,12 @@ Partial Public Class BatchCoding
                         ' Closed after the recursive walk, so the parent stays open while its
                         ' subtree is read.
                         dmDoc.CloseDoc()
+                        dmDoc = Nothing
                     End If
                 End If
             Next
         Catch EX As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(EX.Message & vbCrLf & "Err: GetRef- " & Err)
         End Try
     End Sub
@@ -153,10 +155,10 @@ Partial Public Class BatchCoding
     ''' row 3 holds the path found, and duplicates are matched on row 3.
     ''' </summary>
     Private Sub GetReferencesInfo2(ByVal bvConfig As ISwDMConfiguration14, ByVal parLevel As Integer, ByVal parPath As String, ByVal parCode As String, ByVal parCfg As String, ByVal parSta As String)
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
             Dim swDMConfig As SwDMConfiguration14 = Nothing
             Dim bSuccess As Boolean = True
-            Dim dmDoc As SwDMDocument18
             Dim dmConfigMgr As SwDMConfigurationMgr
             Dim Version As Integer
             Dim swError As SwDmDocumentOpenError
@@ -257,6 +259,7 @@ Partial Public Class BatchCoding
                             GetReferencesInfo2(swDMConfig, parLevel + 1, comPath_re, "", cfg, sIsVir)
                         End If
                         dmDoc.CloseDoc()
+                        dmDoc = Nothing
                     End If
                 ElseIf InStr(sIsVir, "虚") = 0 Then
                     ' Only non-virtual references that could not be found are reported, under
@@ -265,6 +268,7 @@ Partial Public Class BatchCoding
                 End If
             Next
         Catch EX As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(EX.Message & vbCrLf & "Err: GetRef2- " & Err)
         End Try
     End Sub
@@ -290,8 +294,8 @@ Partial Public Class BatchCoding
             dmDoc = g_dmDocMgr.GetDocument(FileName, swDocType, True, swError)
             dmConfigMgr = dmDoc.ConfigurationManager
             Cutlists = dmDoc.GetCutListItems2()
-            dmDoc.CloseDoc()
             If Cutlists Is Nothing Then
+                dmDoc.CloseDoc()
                 ' With no cut list, SelectedFilePath is cleared, which also empties the text the
                 ' reference walkers and FindNewFilePath build candidate paths from.
                 SelectedFilePath.Text = ""
@@ -315,6 +319,8 @@ Partial Public Class BatchCoding
                     End If
                 Next
             Next
+            ' Closed only after the cut-list items' properties are read.
+            dmDoc.CloseDoc()
         Catch ex As Exception
             MsgBox(ex.Message & vbCrLf & "Err: GetCutList")
         End Try
@@ -335,7 +341,7 @@ Partial Public Class BatchCoding
             If Not Folders Is Nothing Then
                 For i = 0 To UBound(Folders)
                     actualNameNew = Folders(i) & fileName
-                    If Dir(actualNameNew) <> "" Then
+                    If Folders(i) <> "" AndAlso Dir(actualNameNew) <> "" Then
                         actualName = actualNameNew
                         Exit For
                     End If

@@ -31,6 +31,7 @@ Partial Public Class BatchCoding
             Next
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             MsgBox(ex.Message & vbCrLf & "出错位置：WriteCSVfileRow")
         End Try
     End Sub
@@ -51,6 +52,7 @@ Partial Public Class BatchCoding
             Next
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
             MsgBox(ex.Message & vbCrLf & "出错位置：WriteCSVfileCol")
         End Try
     End Sub
@@ -103,10 +105,11 @@ Partial Public Class BatchCoding
     End Sub
     Private Function GetCsvFile(ByVal path As String) As String(,)
         Dim thisArray(,) As String = Nothing
+        Dim tp As FileIO.TextFieldParser = Nothing
         Try
             ' The file is read as GBK, so CSV files must be saved in that encoding for non-ASCII
             ' text to survive.
-            Dim tp As New FileIO.TextFieldParser(path, System.Text.Encoding.GetEncoding("GBK"))
+            tp = New FileIO.TextFieldParser(path, System.Text.Encoding.GetEncoding("GBK"))
             tp.TextFieldType = FileIO.FieldType.Delimited
             tp.SetDelimiters(",")
             Dim strLine As String() = Nothing
@@ -124,6 +127,7 @@ Partial Public Class BatchCoding
                 Next
                 count += 1
             End While
+            tp.Close()
 
             ' Transpose into (line, field). Example: 3 lines of 4 fields give tmp(3, 2) and
             ' temp(2, 3). An empty file leaves tmp as Nothing, so UBound throws here and the
@@ -136,6 +140,7 @@ Partial Public Class BatchCoding
             Next
             thisArray = temp
         Catch ex As Exception
+            If tp IsNot Nothing Then tp.Close()
             MsgBox(ex.Message)
         End Try
         Return thisArray

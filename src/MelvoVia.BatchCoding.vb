@@ -104,12 +104,15 @@ Partial Public Class BatchCoding
                             If PropName_Value(j, 1) = "" Then
                                 Err = "3.1-" & g_AsmPrt(3, i)
                                 PropStr = ""
-                                ' The name comes from the template only when the file exists and
-                                ' the template contains "<". Otherwise CodeStr stays empty and the
-                                ' new path is the folder followed by the extension alone.
+                                ' The name comes from the template only when the file exists: its
+                                ' placeholders are filled when it contains "<", else its text is
+                                ' used as it stands. Otherwise the new path is the folder followed
+                                ' by the extension alone.
                                 If Dir(g_AsmPrt(3, i)) <> "" And PropName_Value(j, 0) <> "" Then
                                     If InStr(PropName_Value(j, 0), "<") <> 0 Then
                                         PropStr = GetReplaceStrFromProp(g_AsmPrt(3, i), g_AsmPrt(2, i), PropName_Value(j, 0), "")
+                                    Else
+                                        PropStr = PropName_Value(j, 0)
                                     End If
                                 End If
                                 CodeStr = PropStr
@@ -150,6 +153,8 @@ Partial Public Class BatchCoding
                                     If (Dir(g_AsmPrt(3, i)) <> "" And PropName_Value(j, 0) <> "") Then
                                         If InStr(PropName_Value(j, 0), "<") <> 0 Then
                                             PropStr = GetReplaceStrFromProp(g_AsmPrt(3, i), g_AsmPrt(2, i), PropName_Value(j, 0), "")
+                                        Else
+                                            PropStr = PropName_Value(j, 0)
                                         End If
                                     End If
                                     CodeStr = PropStr
@@ -235,16 +240,24 @@ Partial Public Class BatchCoding
                         ii = GetDocType(DrawNewName)
                         swdocout = g_dmDocMgr.GetDocument(DrawNewName, _
                             ii, False, error_value)
+                        ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                        If swdocout IsNot Nothing Then
+                            Try
+                                SearchOpt = g_dmDocMgr.GetSearchOptionObject()
 
-                        SearchOpt = g_dmDocMgr.GetSearchOptionObject()
-
-                        vVerStr = swdocout.GetAllExternalReferences4( _
-                            SearchOpt, FileName, FromLocArr, BrokenRefsArr)
-                        ' Only the first external reference the drawing reports is replaced, and
-                        ' it is replaced with the model's new path.
-                        swdocout.ReplaceReference(CStr(vVerStr(0)), g_AsmPrt(4, i))
-                        swdocout.Save()
-                        swdocout.CloseDoc()
+                                vVerStr = swdocout.GetAllExternalReferences4( _
+                                    SearchOpt, FileName, FromLocArr, BrokenRefsArr)
+                                ' Each reference to the model's old file name is repointed; other models stay.
+                                If vVerStr IsNot Nothing Then
+                                    For Each r In vVerStr
+                                        If UCase(GetRightStr2(r, "\", True)) = UCase(GetRightStr2(g_AsmPrt(3, i), "\", True)) Then swdocout.ReplaceReference(r, g_AsmPrt(4, i))
+                                    Next
+                                End If
+                                swdocout.Save()
+                            Finally
+                                swdocout.CloseDoc()
+                            End Try
+                        End If
                     End If
                 End If
             Next
@@ -308,14 +321,24 @@ Partial Public Class BatchCoding
                             ii = GetDocType(DrawNewName)
                             swdocout = g_dmDocMgr.GetDocument(DrawNewName, _
                                 ii, False, error_value)
+                            ' A drawing that fails to open is left alone, and it is closed even if the change fails.
+                            If swdocout IsNot Nothing Then
+                                Try
+                                    SearchOpt = g_dmDocMgr.GetSearchOptionObject()
 
-                            SearchOpt = g_dmDocMgr.GetSearchOptionObject()
-
-                            vVerStr = swdocout.GetAllExternalReferences4( _
-                                SearchOpt, FileName, FromLocArr, BrokenRefsArr)
-                            swdocout.ReplaceReference(CStr(vVerStr(0)), g_FilesList(i, 2))
-                            swdocout.Save()
-                            swdocout.CloseDoc()
+                                    vVerStr = swdocout.GetAllExternalReferences4( _
+                                        SearchOpt, FileName, FromLocArr, BrokenRefsArr)
+                                    ' Each reference to the model's old file name is repointed; other models stay.
+                                    If vVerStr IsNot Nothing Then
+                                        For Each r In vVerStr
+                                            If UCase(GetRightStr2(r, "\", True)) = UCase(GetRightStr2(g_FilesList(i, 1), "\", True)) Then swdocout.ReplaceReference(r, g_FilesList(i, 2))
+                                        Next
+                                    End If
+                                    swdocout.Save()
+                                Finally
+                                    swdocout.CloseDoc()
+                                End Try
+                            End If
                         End If
                     End If
                 End If

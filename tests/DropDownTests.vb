@@ -34,6 +34,7 @@ Public Class DropDownTests
                 Dim v = r.Split("|"c)
                 h.Sql("INSERT INTO SK_CodeLevelTable (ID, CLevel, ParentLevel, ChildrenID, ChildrenLevel, TBName) VALUES (@p0, @p1, @p2, @p3, @p4, '分类表')", v(0), v(1), v(2), v(3), v(4))
             Next
+            h.Sql("INSERT INTO SK_CodeLevelTable (ID, CLevel, ParentLevel, ChildrenID, ChildrenLevel, TBName) VALUES (5, 1, '/', 3, '杂项', '其他表')")
             Dim p = h.Doc("p.SLDPRT", "ActiveConfiguration=Default", "[Configuration:Default]", "[Configuration:Alt]")
             Dim f = h.Start()
             h.AddFiles(p)
@@ -55,6 +56,8 @@ Public Class DropDownTests
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(0).Cells(12)
             Assert.Equal("Q235,Q345", Items(f))
             Choose(f, 12, "Q345")
+            ' The list filter keeps to the rule's own table.
+            f.BC_FilterList.Checked = True
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(0).Cells(13)
             Assert.Equal("机械,电气", Items(f))
             Choose(f, 13, "电气")

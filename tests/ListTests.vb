@@ -81,6 +81,11 @@ Public Class ListTests
             f.DataGridViewFiles.CurrentCell = f.DataGridViewFiles.Rows(0).Cells(2)
             f.TSM_Del.PerformClick()
             Assert.Equal("c-N.SLDPRT+,a.SLDPRT", names())
+            ' 重读列表变量 reads each moved row from its own file, with an M rule of start and count.
+            f.BC_Coding.Text = "<产品分类>"
+            f.BC_CodingRule.Text = "M1-1"
+            f.刷新列表ToolStripMenuItem.PerformClick()
+            Assert.Equal({"2", "1"}, {h.Row(0)(3), h.Row(1)(3)})
             f.重置ToolStripMenuItem.PerformClick()
             Assert.Equal(0, f.DataGridViewFiles.Rows.Count)
             Assert.True(f.btnAddFolder.Enabled And f.CheckBoxSubFolder.Checked)

@@ -13,16 +13,21 @@ Public Class RenameTests
     Public Sub RenameAssemblyTreeKeepsReferencesAndSavesThePath()
         Using h As New Harness
             Dim p = Part(h, "p.SLDPRT", "代号=P1", "名称=底板")
-            Dim d = Drawing(h, "p.SLDDRW", p)
+            Dim o = Part(h, "o.SLDPRT")
+            ' A drawing of two models: only the renamed model's reference follows.
+            Dim d = h.Doc("p.SLDDRW", "[References:Default]", o & "|Default|0|0", p & "|Default|0|0")
             Dim asm = h.Doc("asm.SLDASM", "[Configuration:Default]", "代号=A1", "名称=总装", "[References:Default]", p & "|Default|0|0")
             Dim f = h.Start()
             h.ChooseFiles(asm)
             f.btnBrowse_SW.PerformClick()
+            ' A template with no placeholder is the new name as it stands.
+            f.BC_Rename.Text = "[名称=底板]:底板件|" & f.BC_Rename.Text
             f.btnRename.PerformClick()
-            Dim newPart = h.WinFolder & "\MelvoVia_P1_底板.SLDPRT"
+            Dim newPart = h.WinFolder & "\底板件.SLDPRT"
             Dim newAsm = h.WinFolder & "\MelvoVia_A1_总装.SLDASM"
             Assert.Contains(newPart & "|Default", h.Text(newAsm))
-            Assert.Contains(newPart & "|Default", h.Text(h.WinFolder & "\MelvoVia_P1_底板.SLDDRW"))
+            Assert.Contains(newPart & "|Default", h.Text(h.WinFolder & "\底板件.SLDDRW"))
+            Assert.Contains(o & "|Default", h.Text(h.WinFolder & "\底板件.SLDDRW"))
             Assert.False(File.Exists(d.Replace("\", "/")))
             Assert.Equal({newAsm, "MelvoVia_A1_总装.SLDASM"}, h.Row(0).Skip(1).Take(2))
             Assert.Equal(newAsm, f.SelectedFilePath.Text)
@@ -44,6 +49,18 @@ Public Class RenameTests
             Assert.Contains(newPart & "|Default", h.Text(asm))
             Assert.Equal({newPart, "MelvoVia_P1_底板.SLDPRT"}, h.Row(0).Skip(1).Take(2))
             Assert.Contains("更新参考操作完毕。", h.Messages)
+
+            ' An assembly listed before a part: each file is named from its own row.
+            f.重置ToolStripMenuItem.PerformClick()
+            Dim a = h.Doc("a.SLDASM", "[Configuration:Default]", "代号=A1")
+            h.AddFiles(a, newPart)
+            f.BC_Rename.Text = "[^Melvo=1]:<代号>"
+            f.重新命名ToolStripMenuItem.PerformClick()
+            Assert.Equal({"a.SLDASM", "P1.SLDPRT"}, {h.Row(0)(2), h.Row(1)(2)})
+            f.BC_ReplaceReName.Checked = True
+            f.BC_Prefix.Text = "X_"
+            f.重新命名ToolStripMenuItem.PerformClick()
+            Assert.Equal({"X_A.SLDASM", "X_P1.SLDPRT"}, {h.Row(0)(2), h.Row(1)(2)})
         End Using
     End Sub
 
