@@ -41,12 +41,17 @@ Public Class RenameTests
         Using h As New Harness
             Dim p = Part(h, "p.SLDPRT", "代号=P1", "名称=底板")
             Dim asm = h.Doc("up\asm.SLDASM", "[Configuration:Default]", "[References:Default]", p & "|Default|0|0")
+            Dim asm2 = h.Doc("up2\asm.SLDASM", "[Configuration:Default]", "[References:Default]", p & "|Default|0|0")
             Dim f = h.Start()
+            ' Two sibling folders, one name the start of the other: both are scanned.
+            f.BC_PathLevel.Text = "-1"
+            f.BC_PathInclude.Text = "\up" & vbCrLf & "\up2"
             h.AddFiles(p)
             f.重新命名ToolStripMenuItem.PerformClick()
             Dim newPart = h.WinFolder & "\MelvoVia_P1_底板.SLDPRT"
             Assert.True(File.Exists(newPart.Replace("\", "/")))
             Assert.Contains(newPart & "|Default", h.Text(asm))
+            Assert.Contains(newPart & "|Default", h.Text(asm2))
             Assert.Equal({newPart, "MelvoVia_P1_底板.SLDPRT"}, h.Row(0).Skip(1).Take(2))
             Assert.Contains("更新参考操作完毕。", h.Messages)
 
