@@ -276,8 +276,8 @@ Partial Public Class BatchCoding
 #End Region
 #Region "获取钣金明细表信息"
     Private Sub GetCutList(ByVal FileName As String, ByVal CfgName As String)
+        Dim dmDoc As SwDMDocument18 = Nothing
         Try
-            Dim dmDoc As SwDMDocument18
             Dim dmConfigMgr As SwDMConfigurationMgr
             Dim swError As SwDmDocumentOpenError
             Dim swDocType As SwDmDocumentType
@@ -321,7 +321,9 @@ Partial Public Class BatchCoding
             Next
             ' Closed only after the cut-list items' properties are read.
             dmDoc.CloseDoc()
+            dmDoc = Nothing
         Catch ex As Exception
+            If dmDoc IsNot Nothing Then dmDoc.CloseDoc()
             MsgBox(ex.Message & vbCrLf & "Err: GetCutList")
         End Try
     End Sub
