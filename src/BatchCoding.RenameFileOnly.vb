@@ -1,5 +1,6 @@
 Option Strict Off
 Option Explicit On
+Imports Microsoft
 Imports XTCodeLib
 Imports SOLIDWORKS.Interop.swdocumentmgr
 Imports BatchCoding.PublicVariables
