@@ -1,6 +1,5 @@
 Imports SolidWorks.Interop.swdocumentmgr
 Imports System.Data.SqlClient
-Imports DataTable_Sort_Search
 Imports Microsoft.Office.Interop
 
 Partial Public Class BatchCoding

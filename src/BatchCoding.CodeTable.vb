@@ -193,7 +193,7 @@ Partial Public Class BatchCoding
             Dim ExcelData(,) As String
             ReDim ExcelData(ColCount - 1, 0)
 
-            Dim i, j, n As Integer
+            Dim j, n As Integer
             Dim c_InfoValue As String
             c_InfoValue = sheet.Cells(startRow, startCol).Value
             n = 0

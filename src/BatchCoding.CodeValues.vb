@@ -243,7 +243,6 @@ Partial Public Class BatchCoding
     Private Function GetCodeMaxNumber(ByVal VarName As String, ByVal AssCodeNumber As String, ByVal RandomLen As Integer, Optional ByVal CodeEnd_Str As String = "") As String
         Dim GetMaxNumber As String = ""
         Try
-            Dim CodeEnd_Len As Integer
             Dim RandomZero_Str As String = ""     '随机段的0填充 00-99,默认为00
             Dim RandomZero_Len As Integer = RandomLen
             Dim CodeEnd_Len_Cn As Integer = Len(CodeEnd_Str)   'for中文后缀，如变更标记，版次标记等

@@ -372,7 +372,7 @@ Partial Public Class BatchCoding
             ReDim g_cfg_list(intNum - 1)
 
             Err = 1
-            Dim filePath, fileCfg As String
+            Dim fileCfg As String
             fileCfg = ""
             For row = 0 To intNum - 1
                 Err = "1-path=" & DataGridViewFiles.Rows(row).Cells(iCodePath).Value

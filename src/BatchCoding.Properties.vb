@@ -11,7 +11,7 @@ Partial Public Class BatchCoding
             If DataGridViewFiles.Rows.Count = 0 Then Exit Sub
             If DataGridViewFiles.Rows(0).Cells(iCodePath).Value = "" Then Exit Sub
 
-            Dim iFileName, iNumber As String, m As Integer, iPos As Integer = -1, iNum1 As String = ""
+            Dim m As Integer, iPos As Integer = -1, iNum1 As String = ""
             m = DataGridViewFiles.Rows.Count
             For k = 0 To DataGridViewCodeInfo.Rows.Count - 1
                 If DataGridViewCodeInfo.Rows(k).Cells(3).Value = "默认序号" Then
@@ -325,21 +325,20 @@ Partial Public Class BatchCoding
     End Sub
 
     Private Sub SetDocProperty(ByVal FilePath As String, ByVal VarList(,) As String)
-        Dim SwPrpMgr As SwDMCustomPropertiesMgr
         Dim Err1 As Double = 0
         g_Input_OK = True
 
         Dim swApp As SwDMClassFactory
         Dim App As SwDMApplication
         Dim Doc As SwDMDocument18
-        Dim ErrCode, cfgnum, swFileType As Long
-        Dim ret, ErrCode1 As SwDmDocumentOpenError
+        Dim ErrCode, swFileType As Long
+        Dim ErrCode1 As SwDmDocumentOpenError
         Dim cfgMgr As SwDMConfigurationMgr
         Dim Config As SwDMConfiguration14
         Dim CfgNames As String()
         Dim i As Integer
         Dim ii As Object
-        Dim swVer, ReplaceStr, myLink, iFile As String
+        Dim swVer, ReplaceStr As String
         Try
             Config = Nothing
             CfgNames = Nothing
@@ -452,22 +451,13 @@ Partial Public Class BatchCoding
     End Sub
 
     Private Sub SetCutList(ByVal FileName As String, ByVal ListItemName As String, ByVal VarList(,) As String)
-        Dim swApp As SwDMClassFactory
         Dim swDoc As SwDMDocument18
-        Dim swDocMgr As SwDMApplication
         Dim ret As SwDmDocumentOpenError
         Dim docType As SwDmDocumentType
         Dim swCutList As SwDMCutListItem2
         Dim status As Long = 0
         Dim CutListItems As Object
         Dim CfgNames As String = ""
-        Dim Doc As SwDMDocument18
-        Dim ErrCode, cfgnum As Long
-        Dim cfgMgr As SwDMConfigurationMgr
-        Dim Config As SwDMConfiguration14
-        Dim i, iErr As Integer
-        Dim ii As Object
-        Dim swVer, ReplaceStr, myLink, iFile As String
 
         Try
             docType = SwDmDocumentType.swDmDocumentPart
