@@ -261,7 +261,7 @@ Partial Public Class BatchCoding
     Private Sub ShowCodeLevelName()
         Dim tempstr As String
         Dim dt As DataTable
-        Dim num As Integer = 0
+        Dim rowCount As Integer = 0
 
         If G_DBConnOK = False Then Exit Sub
         Try
@@ -273,9 +273,9 @@ Partial Public Class BatchCoding
             tempstr = "SELECT Distinct TBName FROM SK_CodeLevelTable " + WhereStr
             dt = G_ExecuteSQL("", tempstr, "", 1)
             If dt IsNot Nothing Then
-                num = dt.Rows.Count
-                If num <> 0 Then
-                    For i As Integer = 0 To num - 1
+                rowCount = dt.Rows.Count
+                If rowCount <> 0 Then
+                    For i As Integer = 0 To rowCount - 1
                         ComboBoxCodeLevel.Items.Add(dt.Rows(i).Item(0))
                     Next
                 End If
@@ -301,7 +301,7 @@ Partial Public Class BatchCoding
     Private Sub ShowCodeLevelData(listname As String)
         Dim tempstr As String
         Dim dtCodeLevel As DataTable
-        Dim num As Integer = 0
+        Dim rowCount As Integer = 0
 
         Try
 
@@ -314,9 +314,9 @@ Partial Public Class BatchCoding
 
             dtCodeLevel = G_ExecuteSQL("", tempstr, "", 1)
             If dtCodeLevel IsNot Nothing Then
-                num = dtCodeLevel.Rows.Count
+                rowCount = dtCodeLevel.Rows.Count
                 DataGridViewCodeLevel.Rows.Clear()
-                If num <> 0 Then
+                If rowCount <> 0 Then
                     For i As Integer = 0 To dtCodeLevel.Rows.Count - 1
                         DataGridViewCodeLevel.Rows.Add()
                         For j As Integer = 0 To DataGridViewCodeLevel.ColumnCount - 1

@@ -105,7 +105,7 @@ Partial Public Class BatchCoding
                             ' against grid column 2. Value "1" selects the file on a match, and
                             ' the "!" mode has no effect here.
                             If InStr(tempStr(jj, 1), "^") <> 0 Then
-                                If Regex.IsMatch(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(2).Value, tempStr(jj, 1)) Then
+                                If Regex.IsMatch(DataGridViewFiles.Rows(g_FilesList(ii, 0)).Cells(iFileName).Value, tempStr(jj, 1)) Then
                                     If tempStr(jj, 2) = "1" Then
                                         bCheckProp = True
                                     Else
@@ -188,7 +188,7 @@ Partial Public Class BatchCoding
             Dim tempL As New List(Of String)
             Dim fpath As New List(Of String)
             ' With no folder chosen, the folder of the first listed file is used, ending in "\".
-            If iPath = "" Then If DataGridViewFiles IsNot Nothing Then iPath = GetLeftStr2(DataGridViewFiles.Rows(0).Cells(1).Value, "\", True) & "\"
+            If iPath = "" Then If DataGridViewFiles IsNot Nothing Then iPath = GetLeftStr2(DataGridViewFiles.Rows(0).Cells(iCodePath).Value, "\", True) & "\"
             tempPath = iPath
             If iLevel >= 0 Then
                 ' Climbs iLevel + 1 times from iPath; when the path has no more backslashes than

@@ -15,7 +15,7 @@ Partial Public Class BatchCoding
                 Me.DataGridViewFiles.Rows(i).Cells(0).Value = False
                 ' Clears every check first, so afterwards only rows whose column 2 text ends in
                 ' SLDASM per GetRightStr2 are checked.
-                If GetRightStr2(Me.DataGridViewFiles.Rows(i).Cells(2).Value, ".", True).ToUpper = "SLDASM" Then
+                If GetRightStr2(Me.DataGridViewFiles.Rows(i).Cells(iFileName).Value, ".", True).ToUpper = "SLDASM" Then
                     Me.DataGridViewFiles.Rows(i).Cells(0).Value = True
                 End If
             Next

@@ -33,10 +33,10 @@ Partial Public Class BatchCoding
             Dim hitStr As Boolean
 
             Dim OrgName As String
-            Dim f0 As String
-            Dim f1 As String
-            Dim f2 As String
-            Dim f3 As String
+            Dim newPath As String
+            Dim newName As String
+            Dim extName As String
+            Dim oldPath As String
 
             Dim mtype As Long
             Dim openerror As SwDmDocumentOpenError
@@ -109,30 +109,30 @@ Partial Public Class BatchCoding
                             End If
                         End If
 
-                        f1 = s
+                        newName = s
                         ' The extension comes from the file-name cell with its case kept. The new
                         ' file stays in the part's folder.
-                        f2 = "." & PublicVariables.GetRightStr2(DataGridViewFiles.Rows(row).Cells(iFileName).Value, ".", True)
-                        f0 = PublicVariables.GetLeftStr2(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, "\", True) & "\" & f1 & f2
+                        extName = "." & PublicVariables.GetRightStr2(DataGridViewFiles.Rows(row).Cells(iFileName).Value, ".", True)
+                        newPath = PublicVariables.GetLeftStr2(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, "\", True) & "\" & newName & extName
 
-                        f3 = DataGridViewFiles.Rows(row).Cells(iCodePath).Value
+                        oldPath = DataGridViewFiles.Rows(row).Cells(iCodePath).Value
                         ' The file is renamed only if the target name is free. If it is taken,
                         ' nothing is renamed, but the loop still ends.
-                        If Dir(f0) = "" Then
-                            Rename(f3, f0)
+                        If Dir(newPath) = "" Then
+                            Rename(oldPath, newPath)
                             ' The file is renamed either way, but the grid cells follow only when
                             ' the row's column 0 is checked.
                             If DataGridViewFiles.Rows(row).Cells(0).Value Then
-                                DataGridViewFiles.Rows(row).Cells(iFileName).Value = f1 & f2
-                                DataGridViewFiles.Rows(row).Cells(iCodePath).Value = f0
+                                DataGridViewFiles.Rows(row).Cells(iFileName).Value = newName & extName
+                                DataGridViewFiles.Rows(row).Cells(iCodePath).Value = newPath
                                 DataGridViewFiles.Rows(row).Cells(iStatus).Value = DataGridViewFiles.Rows(row).Cells(iStatus).Value & "#重命名"
                             End If
 
                             Dim drwFile, drwFileNew As String
                             ' The drawing must share the part's base name and folder to be found.
-                            drwFile = PublicVariables.GetLeftStr2(f3, ".", True) & ".SLDDRW"
+                            drwFile = PublicVariables.GetLeftStr2(oldPath, ".", True) & ".SLDDRW"
                             If Dir(drwFile) <> "" Then
-                                drwFileNew = PublicVariables.GetLeftStr2(f0, ".", True) & ".SLDDRW"
+                                drwFileNew = PublicVariables.GetLeftStr2(newPath, ".", True) & ".SLDDRW"
                                 If Dir(drwFileNew) = "" Then Rename(drwFile, drwFileNew)
 
                                 ' This also covers a drawing that already had the new name. Its
@@ -155,7 +155,7 @@ Partial Public Class BatchCoding
                                             ' Each reference to the model's old file name is repointed; other models stay.
                                             If fileName IsNot Nothing Then
                                                 For Each r In fileName
-                                                    If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(f3, "\", True)) Then modoc.ReplaceReference(r, f0)
+                                                    If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(oldPath, "\", True)) Then modoc.ReplaceReference(r, newPath)
                                                 Next
                                             End If
 
@@ -173,7 +173,7 @@ Partial Public Class BatchCoding
                         ' A property name containing "^" is treated as a regular expression and
                         ' matched against grid column 2. A value of "1" makes the rule fire.
                         If InStr(st(i, 1), "^") <> 0 Then
-                            If System.Text.RegularExpressions.Regex.IsMatch(DataGridViewFiles.Rows(row).Cells(2).Value, st(i, 1)) Then
+                            If System.Text.RegularExpressions.Regex.IsMatch(DataGridViewFiles.Rows(row).Cells(iFileName).Value, st(i, 1)) Then
                                 If st(i, 2) = "1" Then
                                     hitStr = True
                                 Else
@@ -204,23 +204,23 @@ Partial Public Class BatchCoding
                                 End If
                             End If
 
-                            f1 = s
-                            f2 = "." & PublicVariables.GetRightStr2(DataGridViewFiles.Rows(row).Cells(iFileName).Value, ".", True)
-                            f0 = PublicVariables.GetLeftStr2(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, "\", True) & "\" & f1 & f2
+                            newName = s
+                            extName = "." & PublicVariables.GetRightStr2(DataGridViewFiles.Rows(row).Cells(iFileName).Value, ".", True)
+                            newPath = PublicVariables.GetLeftStr2(DataGridViewFiles.Rows(row).Cells(iCodePath).Value, "\", True) & "\" & newName & extName
 
-                            f3 = DataGridViewFiles.Rows(row).Cells(iCodePath).Value
-                            If Dir(f0) = "" Then
-                                Rename(f3, f0)
+                            oldPath = DataGridViewFiles.Rows(row).Cells(iCodePath).Value
+                            If Dir(newPath) = "" Then
+                                Rename(oldPath, newPath)
                                 If DataGridViewFiles.Rows(row).Cells(0).Value Then
-                                    DataGridViewFiles.Rows(row).Cells(iFileName).Value = f1 & f2
-                                    DataGridViewFiles.Rows(row).Cells(iCodePath).Value = f0
+                                    DataGridViewFiles.Rows(row).Cells(iFileName).Value = newName & extName
+                                    DataGridViewFiles.Rows(row).Cells(iCodePath).Value = newPath
                                     DataGridViewFiles.Rows(row).Cells(iStatus).Value = DataGridViewFiles.Rows(row).Cells(iStatus).Value & "#重命名"
                                 End If
 
                                 Dim drwFile, drwFileNew As String
-                                drwFile = PublicVariables.GetLeftStr2(f3, ".", True) & ".SLDDRW"
+                                drwFile = PublicVariables.GetLeftStr2(oldPath, ".", True) & ".SLDDRW"
                                 If Dir(drwFile) <> "" Then
-                                    drwFileNew = PublicVariables.GetLeftStr2(f0, ".", True) & ".SLDDRW"
+                                    drwFileNew = PublicVariables.GetLeftStr2(newPath, ".", True) & ".SLDDRW"
                                     If Dir(drwFileNew) = "" Then Rename(drwFile, drwFileNew)
 
                                     If Dir(drwFileNew) <> "" Then
@@ -239,7 +239,7 @@ Partial Public Class BatchCoding
                                                 ' Each reference to the model's old file name is repointed; other models stay.
                                                 If fileName IsNot Nothing Then
                                                     For Each r In fileName
-                                                        If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(f3, "\", True)) Then modoc.ReplaceReference(r, f0)
+                                                        If UCase(PublicVariables.GetRightStr2(r, "\", True)) = UCase(PublicVariables.GetRightStr2(oldPath, "\", True)) Then modoc.ReplaceReference(r, newPath)
                                                     Next
                                                 End If
 

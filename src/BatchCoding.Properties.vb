@@ -32,7 +32,7 @@ Partial Public Class BatchCoding
                     DataGridViewFiles.Rows(i).Cells(iPos).Value = i + 1
                 End If
                 If iTime <> -1 Then
-                    iNum1 = DataGridViewFiles.Rows(i).Cells(1).Value
+                    iNum1 = DataGridViewFiles.Rows(i).Cells(iCodePath).Value
                     ' Names tagged with a trailing "[W]" go through GetLeftStr2 first so the tag
                     ' does not reach GetLastWriteTime.
                     If Strings.Right(iNum1, 3) = ("[W]") Then
@@ -50,7 +50,7 @@ Partial Public Class BatchCoding
             If m > 0 Then
                 Err = 6.1
                 For i = 0 To DataGridViewFiles.Rows.Count - 1
-                    iNum1 = DataGridViewFiles.Rows(i).Cells(1).Value
+                    iNum1 = DataGridViewFiles.Rows(i).Cells(iCodePath).Value
                     If Strings.Right(iNum1, 3) = ("[W]") Then
                         iNum1 = GetLeftStr2(iNum1, "[", True)
                     End If

@@ -136,7 +136,7 @@ Partial Public Class BatchCoding
                                 ' True only when the rule value is "1". With no match, Status
                                 ' stays False from the reset above.
                                 If InStr(ArrRen2(K, 1), "^") <> 0 Then
-                                    If System.Text.RegularExpressions.Regex.IsMatch(DataGridViewFiles.Rows(j).Cells(2).Value, ArrRen2(K, 1)) = True Then
+                                    If System.Text.RegularExpressions.Regex.IsMatch(DataGridViewFiles.Rows(j).Cells(iFileName).Value, ArrRen2(K, 1)) = True Then
                                         If ArrRen2(K, 2) = "1" Then
                                             Status = True
                                         Else

@@ -528,7 +528,7 @@ Partial Public Class BatchCoding
                 For i As Integer = 0 To .Rows.Count - 1
                     .Rows(i).Cells(0).Value = False
                     ' The extension is upper-cased, so any case of SLDPRT counts as a part.
-                    If GetRightStr2(DataGridViewFiles.Rows(i).Cells(2).Value, ".", True).ToUpper = "SLDPRT" Then
+                    If GetRightStr2(DataGridViewFiles.Rows(i).Cells(iFileName).Value, ".", True).ToUpper = "SLDPRT" Then
                         DataGridViewFiles.Rows(i).Cells(0).Value = True
                     End If
                 Next

@@ -69,7 +69,7 @@ Partial Public Class BatchCoding
                 ' Rows are matched on path ignoring case. Entries with no matching row stay False
                 ' and are not renamed.
                 For j = 0 To DataGridViewFiles.Rows.Count - 1
-                    If UCase(DataGridViewFiles.Rows(j).Cells(1).Value) = UCase(g_AsmPrt(3, i)) Then
+                    If UCase(DataGridViewFiles.Rows(j).Cells(iCodePath).Value) = UCase(g_AsmPrt(3, i)) Then
                         g_AsmPrt(5, i) = DataGridViewFiles.Rows(j).Cells(0).Value
                         Exit For
                     End If
