@@ -22,7 +22,7 @@ Partial Public Class BatchCoding
 
 
         If BC_SQLDB.Checked = False And BC_CheckCode2.Checked = False And BC_CheckCode3.Checked = False Then
-            MsgBox("未启用任何数据库，无需进行连接测试操作。", 64)
+            MsgBox("未启用任何数据库，无需进行连接测试操作。", vbInformation)
             Exit Sub
         End If
 
